@@ -6,14 +6,16 @@ Public Class frmMain
         Dim RegKey As String = "SOFTWARE\Microsoft\Internet Explorer\Main\FeatureControl\FEATURE_BROWSER_EMULATION"
         Dim MyRegKey As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey)
 
-        ' A missing value counts as not set, so a first start takes this branch; 10000 selects
+        ' A missing key or value counts as not set, so a first start takes this branch; 10000 selects
         ' IE10 mode for the process with this exact file name.
-        If MyRegKey.GetValue("tweetdeckviewer.exe") <> 10000 Then
+        If MyRegKey?.GetValue("tweetdeckviewer.exe") <> 10000 Then
             Try
                 ' Writing under LocalMachine needs administrator rights; without them this throws
                 ' and the elevated restart below runs.
-                MyRegKey = Registry.LocalMachine.OpenSubKey(RegKey, True)
+                MyRegKey?.Close()
+                MyRegKey = Registry.LocalMachine.CreateSubKey(RegKey)
                 MyRegKey.SetValue("tweetdeckviewer.exe", 10000, RegistryValueKind.DWord)
+                MyRegKey.Close()
 
                 Dim ProcessInfo As New ProcessStartInfo
                 ProcessInfo.UseShellExecute = True
@@ -43,6 +45,8 @@ Public Class frmMain
                     End If
                 End Try
             End Try
+        Else
+            MyRegKey.Close()
         End If
 
         ' Extra headers are separated by CRLF.
