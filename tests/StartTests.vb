@@ -11,14 +11,12 @@ Public Class StartTests
         End Get
     End Property
 
-    ' Without the key, the built exe is started as start.sh does, but with no key made beforehand.
-    Private Function Start(Optional KeyExists As Boolean = True) As Process
+    Private Function Start() As Process
         Dim Root As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until File.Exists(Path.Combine(Root, "stubs/start.sh"))
             Root = Path.GetDirectoryName(Root.TrimEnd("/"c))
         Loop
         Dim Info As New ProcessStartInfo("/bin/sh", """" & Path.Combine(Root, "stubs/start.sh") & """")
-        If Not KeyExists Then Info = New ProcessStartInfo("mono", "tweetdeckviewer.exe") With {.WorkingDirectory = Path.Combine(Root, "src/bin/Debug/net48")}
         Info.UseShellExecute = False
         Info.EnvironmentVariables("MONO_REGISTRY_PATH") = Store
         Dim Program As Process = Process.Start(Info)
@@ -45,7 +43,8 @@ Public Class StartTests
     <InlineData(True)>
     <InlineData(False)>
     Public Sub FirstStartWritesTheValueAndRestartsOnce(KeyExists As Boolean)
-        Dim First As Process = Start(KeyExists)
+        If KeyExists Then Directory.CreateDirectory(Path.GetDirectoryName(ValuesFile))
+        Dim First As Process = Start()
         Assert.True(First.WaitForExit(60000), "the first instance did not exit")
         Dim Value = XElement.Load(ValuesFile).Elements("value").Single(Function(v) v.@name = "tweetdeckviewer.exe")
         Assert.Equal("int", Value.@type)
