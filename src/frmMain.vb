@@ -2,7 +2,7 @@ Imports Microsoft.Win32
 
 Public Class frmMain
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim RegKey As String = "SOFTWARE\Microsoft\Internet Explorer\Main\FeatureControl\FEATURE_BROWSER_EMULATION"
         Dim MyRegKey As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey)
 
